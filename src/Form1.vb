@@ -146,8 +146,9 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        ' Closing this form ends the whole application.
-        Application.Exit()
+        ' Closing this form ends the whole application. Application.Exit raises this event again
+        ' with ApplicationExitCall, and Mono does not guard against that, so it is not called twice.
+        If e.CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
     End Sub
 
 #Region "导出到指定文件"
