@@ -27,9 +27,9 @@ Public Class Form1
         '获取快递单号队列
         _nuAry = New String() {}
         Dim ai = 0
-        ' Splitting on CR leaves the LF at the start of each following piece, and that LF is
-        ' removed below.
-        For Each nu As String In TextBox1.Text.Split(New Char() {ChrW(Keys.Enter)})
+        ' Splitting on both CR and LF separates numbers at CR, LF and CRLF line ends; the empty
+        ' piece between CR and LF is skipped below.
+        For Each nu As String In TextBox1.Text.Split(New Char() {ChrW(Keys.Enter), ChrW(Keys.LineFeed)})
             If Not String.IsNullOrEmpty(nu.Trim) Then
                 nu = nu.Replace(ChrW(Keys.Enter), String.Empty).Replace(ChrW(Keys.LineFeed), String.Empty)
                 ' IndexOf returns -1 when the number is absent, so duplicates are dropped and each

@@ -95,11 +95,16 @@ Module Ui
         Return text
     End Function
 
-    Sub Query(ByVal form As Form, ByVal courier As String, ByVal numbers As String)
+    Sub Enter(ByVal form As Form, ByVal courier As String, ByVal numbers As String)
         OnUi(form, Sub()
                        CType(form.Controls("ComboBox1"), ComboBox).SelectedValue = courier
                        form.Controls("TextBox1").Text = numbers
                    End Sub)
+    End Sub
+
+    ''' <summary>Queries the numbers, one a line, and waits till the query ends.</summary>
+    Sub Query(ByVal form As Form, ByVal courier As String, ByVal numbers As String)
+        Enter(form, courier, numbers)
         Click(form, "Button1")
         For i = 1 To 200
             If OnUi(form, Function() form.Controls("Label3").Text) = "全部单号查询完毕！" Then Return
