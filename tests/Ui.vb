@@ -95,6 +95,16 @@ Module Ui
         Return text
     End Function
 
+    ''' <summary>Types the path into the open save dialog and clicks Save.</summary>
+    Sub AnswerSaveDialog(ByVal path As String)
+        Dim dialog = WaitForm("DialogForm")
+        OnUi(dialog, Sub()
+                         Dim controls = dialog.Controls.Cast(Of Control)()
+                         controls.OfType(Of ComboBox).First(Function(box) box.GetType() Is GetType(ComboBox) AndAlso box.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                         controls.OfType(Of Button).First(Function(button) button.Text = "Save").PerformClick()
+                     End Sub)
+    End Sub
+
     Sub Enter(ByVal form As Form, ByVal courier As String, ByVal numbers As String)
         OnUi(form, Sub()
                        CType(form.Controls("ComboBox1"), ComboBox).SelectedValue = courier
