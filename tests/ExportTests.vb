@@ -16,7 +16,7 @@ Public Class ExportTests
             AnswerSaveDialog(_file)
             Assert.Equal("物流信息导出成功。", AnswerMessageBox())
         Finally
-            OnUi(form, AddressOf form.Close)
+            CloseProgram(form)
         End Try
     End Sub
 
@@ -58,7 +58,7 @@ Public Class ExportTests
                 Assert.Equal("没有物流信息可导出", AnswerMessageBox())
             Next
         Finally
-            OnUi(form, AddressOf form.Close)
+            CloseProgram(form)
         End Try
     End Sub
 End Class

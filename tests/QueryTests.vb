@@ -10,7 +10,7 @@ Public Class QueryTests
                           "|2024-5-2 21:45:30|已到达【上海转运中心】", "|2024-5-1 18:10:0|【杭州滨江】已揽收", "", ""}, Rows(form))
             Assert.True(OnUi(form, Function() form.Controls("Button1").Enabled))
         Finally
-            OnUi(form, AddressOf form.Close)
+            CloseProgram(form)
         End Try
     End Sub
 
@@ -29,7 +29,7 @@ Public Class QueryTests
             Assert.Empty(Rows(form))
             Assert.Equal("等待查询...", OnUi(form, Function() form.Controls("Label3").Text))
         Finally
-            OnUi(form, AddressOf form.Close)
+            CloseProgram(form)
         End Try
     End Sub
 
@@ -44,7 +44,7 @@ Public Class QueryTests
                        End Sub)
             Assert.Equal("668031148649", OnUi(form, Function() form.Controls("TextBox1").Text))
         Finally
-            OnUi(form, AddressOf form.Close)
+            CloseProgram(form)
         End Try
     End Sub
 End Class

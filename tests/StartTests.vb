@@ -10,7 +10,7 @@ Public Class StartTests
             Assert.Equal("0", OnUi(form, Function() couriers.SelectedValue))
             Assert.Equal("申通快递", OnUi(form, Function() couriers.GetItemText(couriers.Items(1))))
         Finally
-            OnUi(form, AddressOf form.Close)
+            CloseProgram(form)
         End Try
     End Sub
 End Class

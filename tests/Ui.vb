@@ -38,12 +38,14 @@ End Class
 ''' </summary>
 Module Ui
 
+    Private _program As Thread
+
     ''' <summary>Runs the program's entry point (My.Application) on an STA thread; returns its Form1.</summary>
     Function StartProgram() As Form
         Dim main = GetType(TorviDor.Form1).Assembly.EntryPoint
-        Dim t As New Thread(Sub() main.Invoke(Nothing, New Object() {New String() {}}))
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
+        _program = New Thread(Sub() main.Invoke(Nothing, New Object() {New String() {}}))
+        _program.SetApartmentState(ApartmentState.STA)
+        _program.Start()
         Dim form = WaitForm("Form1")
         ' Mono binds the courier list a moment after the form shows.
         For i = 1 To 100
@@ -52,6 +54,12 @@ Module Ui
         Next
         Throw New TimeoutException("The courier list stayed empty")
     End Function
+
+    ''' <summary>Closes the program and waits till its thread, and so any click it was handling, has ended.</summary>
+    Sub CloseProgram(ByVal form As Form)
+        OnUi(form, AddressOf form.Close)
+        If Not _program.Join(30000) Then Throw New TimeoutException("The program did not end")
+    End Sub
 
     Function WaitForm(ByVal typeName As String) As Form
         For i = 1 To 200
