@@ -142,7 +142,12 @@ Public Class Form1
             Case Else
                 href = "http://tracker.example/?KuaiDi"
         End Select
-        System.Diagnostics.Process.Start(href)
+        ' Since Mono 6.6, Process.Start of an address no longer opens it; on Unix xdg-open does.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            System.Diagnostics.Process.Start("xdg-open", href)
+        Else
+            System.Diagnostics.Process.Start(href)
+        End If
     End Sub
 
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
