@@ -1,5 +1,3 @@
-Imports System.Threading
-
 <Collection("Program")>
 Public Class LinkTests
 
@@ -13,10 +11,7 @@ Public Class LinkTests
             For Each link In {"guanwangLinkLbl", "kefuLinkLbl"}
                 Dim opened = File.ReadAllLines(log).Length
                 Click(form, link)
-                For i = 1 To 100
-                    If File.ReadAllLines(log).Length > opened Then Exit For
-                    Thread.Sleep(100)
-                Next
+                WaitUntil(Function() File.ReadAllLines(log).Length > opened, "The browser did not open")
             Next
             Assert.Equal({"http://tracker.example/?KuaiDi", "http://wpa.qq.com/msgrd?v=3&uin=10000&site=qq&menu=yes"}, File.ReadAllLines(log))
         Finally

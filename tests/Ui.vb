@@ -48,11 +48,8 @@ Module Ui
         _program.Start()
         Dim form = WaitForm("Form1")
         ' Mono binds the courier list a moment after the form shows.
-        For i = 1 To 100
-            If OnUi(form, Function() CType(form.Controls("ComboBox1"), ComboBox).Items.Count) > 0 Then Return form
-            Thread.Sleep(50)
-        Next
-        Throw New TimeoutException("The courier list stayed empty")
+        WaitUntil(Function() OnUi(form, Function() CType(form.Controls("ComboBox1"), ComboBox).Items.Count) > 0, "The courier list stayed empty")
+        Return form
     End Function
 
     ''' <summary>Closes the program and waits till its thread, and so any click it was handling, has ended.</summary>
@@ -61,17 +58,25 @@ Module Ui
         If Not _program.Join(30000) Then Throw New TimeoutException("The program did not end")
     End Sub
 
-    Function WaitForm(ByVal typeName As String) As Form
+    Sub WaitUntil(ByVal done As Func(Of Boolean), ByVal failure As String)
         For i = 1 To 200
-            Try
-                Dim found = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name = typeName AndAlso f.Visible)
-                If found IsNot Nothing Then Return found
-            Catch ex As InvalidOperationException
-                ' Another thread opened or closed a form meanwhile.
-            End Try
+            If done() Then Return
             Thread.Sleep(50)
         Next
-        Throw New TimeoutException("No " & typeName & " opened")
+        Throw New TimeoutException(failure)
+    End Sub
+
+    Function WaitForm(ByVal typeName As String) As Form
+        Dim found As Form = Nothing
+        WaitUntil(Function()
+                      Try
+                          found = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name = typeName AndAlso f.Visible)
+                      Catch ex As InvalidOperationException
+                          ' Another thread opened or closed a form meanwhile.
+                      End Try
+                      Return found IsNot Nothing
+                  End Function, "No " & typeName & " opened")
+        Return found
     End Function
 
     Function OnUi(Of T)(ByVal form As Form, ByVal work As Func(Of T)) As T
@@ -124,11 +129,7 @@ Module Ui
     Sub Query(ByVal form As Form, ByVal courier As String, ByVal numbers As String)
         Enter(form, courier, numbers)
         Click(form, "Button1")
-        For i = 1 To 200
-            If OnUi(form, Function() form.Controls("Label3").Text) = "全部单号查询完毕！" Then Return
-            Thread.Sleep(50)
-        Next
-        Throw New TimeoutException("The query did not end")
+        WaitUntil(Function() OnUi(form, Function() form.Controls("Label3").Text) = "全部单号查询完毕！", "The query did not end")
     End Sub
 
     ''' <summary>The list's rows, their cells joined by |.</summary>
