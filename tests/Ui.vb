@@ -105,6 +105,9 @@ Module Ui
         Dim box = WaitForm("MessageBoxForm")
         Dim text = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)
         OnUi(box, AddressOf box.Close)
+        ' Close only asks the box's modal loop to end; wait till it has, so that no later click or Close runs
+        ' inside it and the next box found is a new one.
+        WaitUntil(Function() Not box.Modal, "The message box stayed open")
         Return text
     End Function
 
