@@ -94,6 +94,8 @@ Public Class Form1
                 tools.SafeCtrl.ControlText(Label3, "全部单号查询完毕！")
             Catch ex As Exception
                 MessageBox.Show("程序出错，错误原因：" & ex.Message, "错误", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                CtrlsEnable(True)
+                tools.SafeCtrl.ControlText(Button1, "开始查询(&Q)")
             End Try
         End SyncLock
     End Sub

@@ -9,6 +9,13 @@ Public Class QueryTests
             Assert.Equal({"668031148649|2024-5-3 14:20:5|已签收，签收人：本人", "|2024-5-3 8:2:0|【上海浦东】派件员正在派件",
                           "|2024-5-2 21:45:30|已到达【上海转运中心】", "|2024-5-1 18:10:0|【杭州滨江】已揽收", "", ""}, Rows(form))
             Assert.True(OnUi(form, Function() form.Controls("Button1").Enabled))
+
+            ' A time the program can't read fails the query; the form must be ready again after the error.
+            Enter(form, "shentong", "668031148651")
+            Click(form, "Button1")
+            Assert.StartsWith("程序出错", AnswerMessageBox())
+            WaitUntil(Function() OnUi(form, Function() form.Controls("Button1").Enabled), "The form stayed busy after a failed query")
+            Assert.Equal("开始查询(&Q)", OnUi(form, Function() form.Controls("Button1").Text))
         Finally
             CloseProgram(form)
         End Try
