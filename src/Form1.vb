@@ -297,10 +297,8 @@ Public Class Form1
 
     '将单号文本转换为半角
     Private Sub TextBox1_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Leave
-        Dim Amessage = TextBox1.Text.Trim
         ' Full-width characters, such as digits typed with a Chinese input method, become
         ' half-width ones.
-        Amessage = StrConv(Amessage, VbStrConv.Narrow, 0)
-        TextBox1.Text = Amessage
+        TextBox1.Text = StrConv(TextBox1.Text.Trim, VbStrConv.Narrow, 0)
     End Sub
 End Class
