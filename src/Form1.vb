@@ -160,7 +160,7 @@ Public Class Form1
 
 #Region "导出到指定文件"
 
-    Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles OutToTxtLinkLbl.LinkClicked, OutToExlLinkLbl.LinkClicked
+    Private Sub OutToTxtLinkLbl_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles OutToTxtLinkLbl.LinkClicked, OutToExlLinkLbl.LinkClicked
         ' Separator rows count here, so any finished query allows an export.
         If ListView1.Items.Count <= 0 Then
             MessageBox.Show("没有物流信息可导出", "提示", MessageBoxButtons.OK, MessageBoxIcon.Information)
